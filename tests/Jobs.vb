@@ -132,3 +132,102 @@ Public Class Jobs
         End Using
     End Sub
 End Class
+
+Public Class ExcelJobs
+
+    <Fact>
+    Public Sub SaveAsXlsThenOpenBringsTheRowsBack()
+        Dim folder = Directory.CreateDirectory(Path.Combine(Site, "xls")).FullName
+        Dim file = Path.Combine(folder, Format(Today, "yyyy-MM-dd") & "订单.xls")
+        Using form = Start()
+            AddRow(form, "A01", "裙", "红", "10.5", "M", "2")
+            AddRow(form, "B02", "裤", "黑", "20", "", "1")
+            form.CmBgeshi.Text = ".xls文档"
+            Click(form.Btnsave, folder)
+            Using stream = IO.File.OpenRead(file)
+                Dim sheet = New NPOI.HSSF.UserModel.HSSFWorkbook(stream).GetSheet("Sheet1")
+                Assert.Equal({"序号", "商家编码", "宝贝名称", "颜色", "单价", "尺码", "数量"}, sheet.GetRow(0).Cells.Select(Function(c) c.StringCellValue))
+                Assert.Equal({True, False, True, False, True, False, False}, Enumerable.Range(0, 7).Select(Function(c) sheet.IsColumnHidden(c)))
+                Assert.Equal(2, sheet.LastRowNum)
+            End Using
+            Click(form.btnclear)
+            Click(form.Button1, "Cancel")
+            Assert.Empty(form.LVcontent.Items)
+            Click(form.Button1, file)
+            Assert.Equal({"A01,裙,红,10.5,M,2件", "B02,裤,黑,20,,1件"}, Rows(form))
+            Assert.Equal("2", form.LVcontent.Items(1).Text)
+        End Using
+    End Sub
+End Class
+
+Public Class FetchJobs
+
+    Private Const List = "list_sold_items.htm"
+
+    Private Shared Function Totals(ByVal form As frmmain) As String()
+        Return {form.TextBox4.Text, form.TextBox1.Text, form.TextBox2.Text, form.TextBox3.Text}
+    End Function
+
+    <Fact>
+    Public Sub FetchAllPagesAddsEveryItemAndTheTotals()
+        Using form = Start()
+            form.Txttime.Text = "100"
+            WaitForPage(form, List)
+            Click(form.Button4)
+            Assert.Equal({"A01 大西豪8F ,雪纺连衣裙,红色,10.00,M,2", "B02 国大3F ,牛仔短裤,,12.50,,1", "A01 大西豪8F ,雪纺连衣裙,红色,10.00,M,1",
+                          "C03 富丽2F ,针织开衫,黑色,15.00,L,2", "D04 女人街1F ,棉袜,白色,9.90,,1", "B02 国大3F ,牛仔短裤,蓝色,12.00,S,2",
+                          "E05 机筑巷1F ,风衣,卡其色,60.00,XL,1", "A01 大西豪8F ,雪纺连衣裙,白色,10.00,S,2", "C03 富丽2F ,针织开衫,灰色,15.00,M,2",
+                          "F06 金马1F ,发夹,粉色,5.00,,3", "E05 机筑巷1F ,风衣,黑色,40.00,L,1", "D04 女人街1F ,棉袜,黑色,10.00,,2",
+                          "G07 大时代1F ,围巾,红色,15.00,,1"}, Rows(form))
+            Assert.Equal({"13", "306", "347", "40"}, Totals(form))
+            Click(form.Button4)
+            Assert.Equal({"26", "918", "694", "80"}, Totals(form))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub FetchThisPageReadsOnlyTheLoadedPage()
+        Using form = Start()
+            form.Txttime.Text = "100"
+            form.ChBsingle.Checked = True
+            WaitForPage(form, List)
+            Click(form.Button4)
+            Assert.Equal(6, form.LVcontent.Items.Count)
+            Assert.Equal({"6", "106", "126", "19"}, Totals(form))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub FetchAllOfMoreThanTenPages()
+        Dim orders = Path.Combine(Site, "orders.txt")
+        Dim served = File.ReadAllText(orders)
+        File.WriteAllLines(orders, Enumerable.Range(1, 55).Select(Function(n) "1" & vbTab & "0" & vbTab & "P" & n & "|x|颜色:红|尺码:M|1|1"))
+        Try
+            Using form = Start()
+                form.Txttime.Text = "100"
+                WaitForPage(form, List)
+                Click(form.Button4)
+                Assert.Equal(Enumerable.Range(1, 55).Select(Function(n) "P" & n), Rows(form).Select(Function(row) row.Split(","c)(0)))
+            End Using
+        Finally
+            File.WriteAllText(orders, served)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub OpenWebPageFollowsTheHomePageOnToTheList()
+        Using form = Start()
+            WaitForPage(form, List)
+            Dim loaded As New List(Of String)
+            AddHandler form.WebBrowser1.DocumentCompleted, Sub(sender, e) loaded.Add(e.Url.Host)
+            form.cbnet.Text = "http://www.taobao.com/?c_isScure=true&quicklogin=true&oslanguage&sr=1366*768&osVer=windows%7C6.1&naviVer=ie%7C8&from=tb"
+            Click(form.Button2)
+            WaitUntil(Function() loaded.Count = 2)
+            Assert.Equal({"www.taobao.com", "trade.taobao.com"}, loaded)
+            form.cbnet.Text = CStr(form.cbnet.Items(0))
+            Click(form.Button2)
+            WaitForPage(form, "login.jhtml")
+            Assert.Contains("登录页", form.WebBrowser1.Document.Body.InnerHtml)
+        End Using
+    End Sub
+End Class

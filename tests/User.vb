@@ -34,6 +34,7 @@ Friend Module User
         Threading.Thread.Sleep(1500)
         Environment.SetEnvironmentVariable("http_proxy", "http://127.0.0.1:" & port)
         Environment.SetEnvironmentVariable("BROWSER_LOG", BrowserLog)
+        Environment.SetEnvironmentVariable("MONO_BROWSER_ENGINE", "webkit")
         Dim stubBin = Path.GetFullPath(Path.Combine(here, "../../../../stubs/browser"))
         Environment.SetEnvironmentVariable("PATH", stubBin & ":" & Environment.GetEnvironmentVariable("PATH"))
     End Sub
@@ -67,6 +68,21 @@ Friend Module User
     Friend Sub AddRow(ByVal form As frmmain, ParamArray cells As String())
         Dim item = form.LVcontent.Items.Add(CStr(form.LVcontent.Items.Count + 1))
         item.SubItems.AddRange(cells)
+    End Sub
+
+    ''' <summary>Lets the window work until done holds, for ten seconds at most.</summary>
+    Friend Sub WaitUntil(ByVal done As Func(Of Boolean))
+        Dim clock = Stopwatch.StartNew()
+        Do Until done() OrElse clock.ElapsedMilliseconds > 10000
+            Application.DoEvents()
+            Threading.Thread.Sleep(20)
+        Loop
+        Assert.True(done())
+    End Sub
+
+    ''' <summary>Waits for the embedded browser to finish loading a page whose address contains part.</summary>
+    Friend Sub WaitForPage(ByVal form As frmmain, ByVal part As String)
+        WaitUntil(Function() form.WebBrowser1.Document IsNot Nothing AndAlso form.WebBrowser1.Url.AbsoluteUri.Contains(part))
     End Sub
 
     Friend Function Rows(ByVal form As frmmain) As String()
