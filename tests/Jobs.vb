@@ -10,10 +10,10 @@ Public Class Jobs
 
     <Fact>
     Public Sub StartCountsThisRunAndShowsTheRemainingUses()
-        SaveSetting("MyApp", "set", "times", "0")
+        Dim before = Times()
         Using form = Start()
-            Assert.Equal({"現在剩下:1000次使用机会，好好珍惜！获取正式版本无限制、软件内置广告、软件定制请联系邮箱：service@shop.example，电话13900000000，QQ10000000"}, Messages)
-            Assert.Equal(1, Times())
+            Assert.Equal({"現在剩下:" & (1000 - before) & "次使用机会，好好珍惜！获取正式版本无限制、软件内置广告、软件定制请联系邮箱：service@shop.example，电话13900000000，QQ10000000"}, Messages)
+            Assert.Equal(before + 1, Times())
             Assert.True(form.Visible)
         End Using
     End Sub

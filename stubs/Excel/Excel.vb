@@ -19,14 +19,14 @@ Namespace Microsoft.Office.Interop.Excel
         Public ReadOnly Property Workbooks As New Workbooks
 
         Public Sub Quit()
-            For Each book In Workbooks.Open_.ToArray()
+            For Each book In Workbooks.OpenBooks.ToArray()
                 book.Close()
             Next
         End Sub
     End Class
 
     Public Class Workbooks
-        Friend ReadOnly Open_ As New List(Of Workbook)
+        Friend ReadOnly OpenBooks As New List(Of Workbook)
 
         Public Function Add() As Workbook
             Dim book As New HSSFWorkbook()
@@ -43,12 +43,12 @@ Namespace Microsoft.Office.Interop.Excel
         ''' <summary>Index is 1-based, as in Excel.</summary>
         Default Public ReadOnly Property Item(ByVal Index As Integer) As Workbook
             Get
-                Return Open_(Index - 1)
+                Return OpenBooks(Index - 1)
             End Get
         End Property
 
         Private Function Track(ByVal book As Workbook) As Workbook
-            Open_.Add(book)
+            OpenBooks.Add(book)
             Return book
         End Function
     End Class
@@ -79,7 +79,7 @@ Namespace Microsoft.Office.Interop.Excel
 
         Public Sub Close(Optional ByVal SaveChanges As Object = Nothing)
             Book.Close()
-            owner.Open_.Remove(Me)
+            owner.OpenBooks.Remove(Me)
         End Sub
 
         ''' <summary>One shared cell style for each font size and alignment, as the file format allows only a few thousand.</summary>
@@ -212,10 +212,7 @@ Namespace Microsoft.Office.Interop.Excel
             End Get
         End Property
 
-        Public Property Hidden As Boolean
-            Get
-                Return sheet.Sheet.IsColumnHidden(col1 - 1)
-            End Get
+        Public WriteOnly Property Hidden As Boolean
             Set(ByVal value As Boolean)
                 For c = col1 To col2
                     sheet.Sheet.SetColumnHidden(c - 1, value)
@@ -224,10 +221,7 @@ Namespace Microsoft.Office.Interop.Excel
         End Property
 
         ''' <summary>In characters.</summary>
-        Public Property ColumnWidth As Double
-            Get
-                Return sheet.Sheet.GetColumnWidth(col1 - 1) / 256
-            End Get
+        Public WriteOnly Property ColumnWidth As Double
             Set(ByVal value As Double)
                 For c = col1 To col2
                     sheet.Sheet.SetColumnWidth(c - 1, CInt(value * 256))
@@ -240,7 +234,7 @@ Namespace Microsoft.Office.Interop.Excel
                 Dim row = sheet.Sheet.GetRow(row1 - 1)
                 Dim cell = If(row Is Nothing, Nothing, row.GetCell(col1 - 1))
                 If cell Is Nothing Then Return Nothing
-                Select Case If(cell.CellType = CellType.Formula, cell.CachedFormulaResultType, cell.CellType)
+                Select Case cell.CellType
                     Case CellType.Numeric : Return cell.NumericCellValue
                     Case CellType.Boolean : Return cell.BooleanCellValue
                     Case CellType.String : Return cell.StringCellValue
@@ -263,10 +257,7 @@ Namespace Microsoft.Office.Interop.Excel
 
         Public ReadOnly Property Font As New Font(Me)
 
-        Public Property HorizontalAlignment As Object
-            Get
-                Return If(FirstCell().CellStyle.Alignment = NPOI.SS.UserModel.HorizontalAlignment.Center, XlHAlign.xlHAlignCenter, Nothing)
-            End Get
+        Public WriteOnly Property HorizontalAlignment As Object
             Set(ByVal value As Object)
                 If CInt(value) <> XlHAlign.xlHAlignCenter Then Throw New ArgumentException("Only centring is kept.")
                 Restyle(FontSize(), NPOI.SS.UserModel.HorizontalAlignment.Center)
@@ -294,10 +285,7 @@ Namespace Microsoft.Office.Interop.Excel
             Me.range = range
         End Sub
 
-        Public Property Size As Double
-            Get
-                Return range.FontSize()
-            End Get
+        Public WriteOnly Property Size As Double
             Set(ByVal value As Double)
                 range.Restyle(value, range.FirstCell().CellStyle.Alignment)
             End Set

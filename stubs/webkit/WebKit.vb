@@ -103,7 +103,6 @@ Namespace Mono.WebKit
 
         Public ReadOnly Property Document As Page
         Public ReadOnly Property Navigation As New Navigation(Me)
-        Public ReadOnly Property Initialized As Boolean = True
 
         Public Function Load(ByVal handle As IntPtr, ByVal width As Integer, ByVal height As Integer) As Boolean
             Return True
@@ -197,15 +196,8 @@ Namespace Mono.WebKit
             engine.Go(url)
         End Sub
 
-        Public Sub Go(ByVal url As String, ByVal flags As LoadFlags)
-            engine.Go(url)
-        End Sub
-
         Public Sub Reload(ByVal options As ReloadOption)
             If engine.Document IsNot Nothing Then engine.Go(engine.Document.Url)
-        End Sub
-
-        Public Sub [Stop]()
         End Sub
     End Class
 
