@@ -1,6 +1,3 @@
-Imports System.IO
-Imports System.Text
-Imports 淘商码
 
 Public Class Jobs
 

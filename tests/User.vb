@@ -2,9 +2,7 @@
 ' server reached through http_proxy, with the stand-in system browser on PATH, and a user who
 ' answers each message box and file dialog. The test command gives the process a fresh HOME,
 ' so the trial count that the tests see is their own.
-Imports System.IO
 Imports System.Reflection
-Imports 淘商码
 
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
@@ -49,7 +47,7 @@ Friend Module User
         Dim form As New frmmain()
         Dim timer As New Timer() With {.Interval = 100}
         AddHandler timer.Tick, AddressOf AnswerBoxes
-        AddHandler form.FormClosed, Sub() timer.Dispose()
+        AddHandler form.Disposed, Sub() timer.Dispose()
         timer.Start()
         form.Show()
         Return form
