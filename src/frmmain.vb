@@ -52,7 +52,7 @@ Public Class frmmain
                 oSheet.Columns(5).EntireColumn.Hidden = True
                 oSheet.Columns(6).ColumnWidth = 6
                 oSheet.Columns(7).ColumnWidth = 6
-                oSheet.Activesheet.font.name = "黑体"
+                oSheet.Cells.Font.Name = "黑体"
                 oSheet.Cells(1, 1).Value = "序号"
                 oSheet.Cells(1, 2).Value = "商家编码"
                 oSheet.Cells(1, 3).Value = "宝贝名称"
@@ -143,9 +143,15 @@ Public Class frmmain
         WebBrowser1.Navigate("http://trade.taobao.com/trade/itemlist/list_sold_items.htm?spm=a1z0e.1.10032.2.U4wa3v&token=null&user_type=1&_fmt.q._0.c=ALL&_fmt.q._0.au=PAID&event_submit_do_query=1&action=itemlist%2Fquery_action&nekot=")
         '以下检查更新功能
         Dim client As New System.Net.WebClient() '新建一个Webclient
-        Dim stream As New System.IO.StreamReader(client.OpenRead("http://help.example/tutorial"), System.Text.Encoding.Default)
-        Dim str As String = stream.ReadToEnd() '读取整个流
-        stream.Close()
+        Dim str As String
+        Try
+            Dim stream As New System.IO.StreamReader(client.OpenRead("http://help.example/tutorial"), System.Text.Encoding.Default)
+            str = stream.ReadToEnd() '读取整个流
+            stream.Close()
+        Catch ex As System.Net.WebException
+            ' Without the page there is nothing to compare, so the update check is skipped.
+            Exit Sub
+        End Try
         Dim mc As System.Text.RegularExpressions.Match '保存匹配到的值
         Dim mc1 As System.Text.RegularExpressions.Match '保存匹配到的值
         Dim V, t As String '声明变量，保存匹配到的值
@@ -337,8 +343,11 @@ Public Class frmmain
 
     Private Sub Button4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button4.Click
         lbllog.Text = "加载中,请耐心等待！"
+        Dim started As Date = Now
+        ' Rows already in the list were counted into the boxes when they were added.
+        Dim firstNew As Integer = LVcontent.Items.Count
         If ChBsingle.Checked = False Then
-            Dim Sum2, sum, gangsum As Integer
+            Dim Sum2, sum, gangsum As Double
             If InStr(WebBrowser1.Document.Body.InnerHtml, "显示更多页码") Then
                 For Each HELet As HtmlElement In WebBrowser1.Document.GetElementsByTagName("a")
                     If HELet.OuterHtml.Contains("return changePage('" & 11 & "')") Then
@@ -356,16 +365,19 @@ Public Class frmmain
             ' If "var max_page" is absent, the capture is empty and the conversion to Integer
             ' throws before any page is read.
             tmp = Regex.Match(WebBrowser1.Document.Body.InnerHtml, "var max_page = ""([\S\s]*?)"";").Groups(1).Value
-            ' Pages are visited from 1 to tmp in order. If no link for page i is found, whatever
-            ' page is loaded is parsed again after the wait.
+            ' Pages are visited from 1 to tmp in order. If no link for page i is found, the page
+            ' loaded is parsed only for page 1; for a later page it was parsed at i - 1.
             For i As Integer = 1 To tmp
+                Dim clicked As Boolean = False
                 For Each HELet As HtmlElement In WebBrowser1.Document.GetElementsByTagName("a")
                     If HELet.OuterHtml.Contains("return changePage('" & i & "')") Then
                         HELet.InvokeMember("click")
+                        clicked = True
                         lbllog.Text = "共" & tmp & "页，正在打开第" & i & "页"
                         Exit For '找到就结束循环
                     End If
                 Next
+                If Not clicked AndAlso i > 1 Then Continue For
                 System.Threading.Thread.Sleep(Txttime.Text)
                 Application.DoEvents()
                 Dim tm2 As String = ""
@@ -380,12 +392,10 @@ Public Class frmmain
                     Dim tmp2, tmp3, tmp4 As String
                     tmp2 = Regex.Match(safstring2, "<STRONG class=J_OrderPrice>([\S\s]*?)</STRONG>").Groups(1).Value
                     tmp3 = Regex.Match(safstring2, "<SPAN class=J_PostFee>([\S\s]*?)</SPAN>").Groups(1).Value
-                    ' Each captured amount is a String. Adding it to an Integer converts it to
-                    ' Double and rounds back to Integer at every step, with ties going to the even
-                    ' number. For order prices "12.50" and "7.30": 0 + 12.5 = 12.5 → 12, then 12 +
-                    ' 7.3 = 19.3 → 19. An empty capture cannot convert and throws.
-                    sum += tmp2
-                    gangsum += tmp3
+                    ' Each captured amount is a String read with Val, so cents are kept and an
+                    ' empty capture counts as 0.
+                    sum += Val(tmp2)
+                    gangsum += Val(tmp3)
                 Next
                 Dim regex1 As New System.Text.RegularExpressions.Regex("<DIV class=pic-info>([\S\s]*?)<BR></TD>")
                 Dim m As System.Text.RegularExpressions.MatchCollection = regex1.Matches(tm2)
@@ -424,12 +434,11 @@ Public Class frmmain
                     LVcontent.Items.Add(lvi)
                 Next
             Next
-            For i As Integer = 0 To LVcontent.Items.Count - 1
-                ' Price times quantity over every row now in the list, including rows from earlier
-                ' fetches or imports. Val("12.50") * Val("2") = 25, stored as Integer.
+            For i As Integer = firstNew To LVcontent.Items.Count - 1
+                ' Price times quantity over the rows this click added. Val("12.50") * Val("2") = 25.
                 Sum2 += Val(LVcontent.Items(i).SubItems(4).Text) * Val(LVcontent.Items(i).SubItems(6).Text)
             Next
-            lbllog.Text = "共" & tmp & "页，共用时" & t & "秒!"
+            lbllog.Text = "共" & tmp & "页，共用时" & DateDiff(DateInterval.Second, started, Now) & "秒!"
             TextBox4.Text = LVcontent.Items.Count
             ' The box text is converted to a number and this run's amount is added to it, so the
             ' boxes accumulate across clicks.
@@ -440,7 +449,7 @@ Public Class frmmain
 
         Else
             ' Single-page mode parses only the page currently loaded, after the same wait.
-            Dim Sum2, sum, gangsum As Integer
+            Dim Sum2, sum, gangsum As Double
             System.Threading.Thread.Sleep(Txttime.Text)
             Application.DoEvents()
             Dim tm2 As String = ""
@@ -453,10 +462,9 @@ Public Class frmmain
                 Dim tmp2, tmp3, tmp4 As String
                 tmp2 = Regex.Match(safstring2, "<STRONG class=J_OrderPrice>([\S\s]*?)</STRONG>").Groups(1).Value
                 tmp3 = Regex.Match(safstring2, "<SPAN class=J_PostFee>([\S\s]*?)</SPAN>").Groups(1).Value
-                ' Same per-order summing as the multi-page branch: every String amount is rounded
-                ' back to Integer as it is added.
-                sum += tmp2
-                gangsum += tmp3
+                ' Same per-order summing as the multi-page branch.
+                sum += Val(tmp2)
+                gangsum += Val(tmp3)
             Next
             Dim regex1 As New System.Text.RegularExpressions.Regex("<DIV class=pic-info>([\S\s]*?)<BR></TD>")
             Dim m As System.Text.RegularExpressions.MatchCollection = regex1.Matches(tm2)
@@ -486,10 +494,10 @@ Public Class frmmain
                 lvi.SubItems.Add(str6)
                 LVcontent.Items.Add(lvi)
             Next
-            For i As Integer = 0 To LVcontent.Items.Count - 1
+            For i As Integer = firstNew To LVcontent.Items.Count - 1
                 Sum2 += Val(LVcontent.Items(i).SubItems(4).Text) * Val(LVcontent.Items(i).SubItems(6).Text)
             Next
-            lbllog.Text = "当前页面共用时" & t & "秒"
+            lbllog.Text = "当前页面共用时" & DateDiff(DateInterval.Second, started, Now) & "秒"
             TextBox4.Text = LVcontent.Items.Count
             TextBox1.Text = TextBox1.Text + Sum2
             TextBox2.Text = TextBox2.Text + sum

@@ -26,6 +26,11 @@ Public Class Jobs
                 Assert.Equal("有新版本：1.6.0,更新时间：2015.1.1", Messages(1))
                 Assert.True(form.Visible)
             End Using
+            File.Delete(tutorial)
+            Using form = Start()
+                Assert.Single(Messages)
+                Assert.True(form.Visible)
+            End Using
         Finally
             File.WriteAllText(tutorial, served)
         End Try
@@ -146,6 +151,7 @@ Public Class ExcelJobs
                 Assert.Equal({"序号", "商家编码", "宝贝名称", "颜色", "单价", "尺码", "数量"}, sheet.GetRow(0).Cells.Select(Function(c) c.StringCellValue))
                 Assert.Equal({True, False, True, False, True, False, False}, Enumerable.Range(0, 7).Select(Function(c) sheet.IsColumnHidden(c)))
                 Assert.Equal(2, sheet.LastRowNum)
+                Assert.All({sheet.GetRow(0).GetCell(1), sheet.GetRow(1).GetCell(1)}, Sub(cell) Assert.Equal("黑体", cell.CellStyle.GetFont(sheet.Workbook).FontName))
             End Using
             Click(form.btnclear)
             Click(form.Button1, "Cancel")
@@ -176,9 +182,9 @@ Public Class FetchJobs
                           "E05 机筑巷1F ,风衣,卡其色,60.00,XL,1", "A01 大西豪8F ,雪纺连衣裙,白色,10.00,S,2", "C03 富丽2F ,针织开衫,灰色,15.00,M,2",
                           "F06 金马1F ,发夹,粉色,5.00,,3", "E05 机筑巷1F ,风衣,黑色,40.00,L,1", "D04 女人街1F ,棉袜,黑色,10.00,,2",
                           "G07 大时代1F ,围巾,红色,15.00,,1"}, Rows(form))
-            Assert.Equal({"13", "306", "347", "40"}, Totals(form))
+            Assert.Equal({"13", "306.4", "346.4", "40"}, Totals(form))
             Click(form.Button4)
-            Assert.Equal({"26", "918", "694", "80"}, Totals(form))
+            Assert.Equal({"26", "612.8", "692.8", "80"}, Totals(form))
         End Using
     End Sub
 
@@ -190,7 +196,7 @@ Public Class FetchJobs
             WaitForPage(form, List)
             Click(form.Button4)
             Assert.Equal(6, form.LVcontent.Items.Count)
-            Assert.Equal({"6", "106", "126", "19"}, Totals(form))
+            Assert.Equal({"6", "106.4", "125.4", "19"}, Totals(form))
         End Using
     End Sub
 
@@ -209,6 +215,20 @@ Public Class FetchJobs
         Finally
             File.WriteAllText(orders, served)
         End Try
+    End Sub
+
+    <Fact>
+    Public Sub FetchAllReadsAListWithoutPageLinksOnce()
+        Using form = Start()
+            form.Txttime.Text = "100"
+            WaitForPage(form, List)
+            Dim page = New Net.WebClient().DownloadString(form.WebBrowser1.Url.GetLeftPart(UriPartial.Path) & "?pageNum=3")
+            File.WriteAllText(Path.Combine(Site, "shop.example/no-links.htm"), Text.RegularExpressions.Regex.Replace(page, "<A onclick=[^>]*>\d+</A>", ""))
+            form.WebBrowser1.Navigate("http://shop.example/no-links.htm")
+            WaitForPage(form, "no-links")
+            Click(form.Button4)
+            Assert.Equal({"D04 女人街1F ,棉袜,黑色,10.00,,2", "G07 大时代1F ,围巾,红色,15.00,,1"}, Rows(form))
+        End Using
     End Sub
 
     <Fact>

@@ -84,9 +84,11 @@ Namespace Microsoft.Office.Interop.Excel
 
         ''' <summary>One shared cell style for each font size and alignment, as the file format allows only a few thousand.</summary>
         Friend Function StyleFor(ByVal size As Double, ByVal align As HorizontalAlignment) As ICellStyle
-            Dim key = size & "|" & align
+            Dim name = Book.GetFontAt(0).FontName
+            Dim key = size & "|" & align & "|" & name
             If Not styles.ContainsKey(key) Then
                 Dim font = Book.CreateFont()
+                font.FontName = name
                 font.FontHeightInPoints = size
                 Dim style = Book.CreateCellStyle()
                 style.SetFont(font)
@@ -128,10 +130,10 @@ Namespace Microsoft.Office.Interop.Excel
             Me.Sheet = sheet
         End Sub
 
-        ''' <summary>A worksheet has no active sheet; Excel refuses the call, and so does this.</summary>
-        Public ReadOnly Property Activesheet As Object
+        ''' <summary>Every cell of the sheet.</summary>
+        Public ReadOnly Property Cells As Range
             Get
-                Throw New MissingMemberException("Worksheet", "Activesheet")
+                Return New Range(Me, 1, 1, 65536, 256)
             End Get
         End Property
 
@@ -180,7 +182,7 @@ Namespace Microsoft.Office.Interop.Excel
 
     ''' <summary>A block of cells, 1-based and inclusive. Value, Font and alignment act on its first cell.</summary>
     Public Class Range
-        Private ReadOnly sheet As Worksheet
+        Friend ReadOnly sheet As Worksheet
         Private ReadOnly row1, col1, row2, col2 As Integer
 
         Friend Sub New(ByVal sheet As Worksheet, ByVal row1 As Integer, ByVal col1 As Integer, ByVal row2 As Integer, ByVal col2 As Integer)
@@ -284,6 +286,13 @@ Namespace Microsoft.Office.Interop.Excel
         Friend Sub New(ByVal range As Range)
             Me.range = range
         End Sub
+
+        ''' <summary>Names the workbook's default font, which every cell and every later size or alignment uses; frmmain sets it on all cells.</summary>
+        Public WriteOnly Property Name As String
+            Set(ByVal value As String)
+                range.sheet.Parent.Book.GetFontAt(0).FontName = value
+            End Set
+        End Property
 
         Public WriteOnly Property Size As Double
             Set(ByVal value As Double)
