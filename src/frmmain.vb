@@ -249,7 +249,7 @@ Public Class frmmain
 
     Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button3.Click
         Application.DoEvents()
-        Dim i, i2, i3, j As Integer
+        Dim i, i2, j As Integer
         For i = 0 To LVcontent.Items.Count - 1
             For i2 = 0 To Form2.ComboBox1.Items.Count - 1
                 ' Pairs are matched by index, so ComboBox2 must hold at least as many items as
@@ -287,7 +287,6 @@ Public Class frmmain
         Dim oExcel As Excel.Application
         Dim oBook As Excel.Workbook
         Dim oSheet As Excel.Worksheet
-        Dim oRange As Excel.Range
         oExcel = CreateObject("Excel.Application")
         Dim FilePath As String   ' 路径
         OpenFileDialog1.Filter = "Excel文件（*.xls）|*.xls|Excel文件（*.xlsm）|*.xlsm|Excel文件（*.csv）|*.csv"
@@ -304,13 +303,10 @@ Public Class frmmain
         ' "Sheet1" in the first open workbook, so the file needs a sheet with that name.
         oSheet = oBook.Worksheets.Item(1) '取得sheet1  
         Dim rowsint As Integer '取得行数  
-        Dim colsint As Integer '取得列数  
         ' Taken as the last row, which holds when data starts in row 1: a header plus 5 rows gives
         ' 6, so rows 2 to 6 are read. Columns 2 to 7 match the layout Btnsave writes, skipping the
         ' index column.
         rowsint = oSheet.UsedRange.Rows.Count
-        colsint = oSheet.UsedRange.Columns.Count
-        oRange = oSheet.Range("A2:H" & rowsint)
         Dim i As Integer
         For i = 2 To rowsint
             '循环  
@@ -380,8 +376,7 @@ Public Class frmmain
                 If Not clicked AndAlso i > 1 Then Continue For
                 System.Threading.Thread.Sleep(Txttime.Text)
                 Application.DoEvents()
-                Dim tm2 As String = ""
-                tm2 = WebBrowser1.Document.Body.InnerHtml
+                Dim tm2 As String = WebBrowser1.Document.Body.InnerHtml
                 ' The patterns expect upper-case tag names and unquoted class attributes. If
                 ' InnerHtml comes back in another form, every capture is empty.
                 Dim regex2 As New System.Text.RegularExpressions.Regex("<TD class=order-price([\S\s]*?)</TD></TR>")
@@ -389,7 +384,7 @@ Public Class frmmain
                 Dim safstring2 As String
                 For i2 As Integer = 0 To m2.Count - 1
                     safstring2 = m2(i2).Value
-                    Dim tmp2, tmp3, tmp4 As String
+                    Dim tmp2, tmp3 As String
                     tmp2 = Regex.Match(safstring2, "<STRONG class=J_OrderPrice>([\S\s]*?)</STRONG>").Groups(1).Value
                     tmp3 = Regex.Match(safstring2, "<SPAN class=J_PostFee>([\S\s]*?)</SPAN>").Groups(1).Value
                     ' Each captured amount is a String read with Val, so cents are kept and an
@@ -452,14 +447,13 @@ Public Class frmmain
             Dim Sum2, sum, gangsum As Double
             System.Threading.Thread.Sleep(Txttime.Text)
             Application.DoEvents()
-            Dim tm2 As String = ""
-            tm2 = WebBrowser1.Document.Body.InnerHtml
+            Dim tm2 As String = WebBrowser1.Document.Body.InnerHtml
             Dim regex2 As New System.Text.RegularExpressions.Regex("<TD class=order-price([\S\s]*?)</TD></TR>")
             Dim m2 As System.Text.RegularExpressions.MatchCollection = regex2.Matches(tm2)
             Dim safstring2 As String
             For i2 As Integer = 0 To m2.Count - 1
                 safstring2 = m2(i2).Value
-                Dim tmp2, tmp3, tmp4 As String
+                Dim tmp2, tmp3 As String
                 tmp2 = Regex.Match(safstring2, "<STRONG class=J_OrderPrice>([\S\s]*?)</STRONG>").Groups(1).Value
                 tmp3 = Regex.Match(safstring2, "<SPAN class=J_PostFee>([\S\s]*?)</SPAN>").Groups(1).Value
                 ' Same per-order summing as the multi-page branch.
@@ -517,7 +511,6 @@ Public Class frmmain
     End Sub
 
     Private Sub Button5_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button5.Click
-        Dim filename As String
         Dim mFileStream As System.IO.FileStream
         Dim message As String
         Dim mStreamWriter As System.IO.StreamWriter
@@ -525,7 +518,6 @@ Public Class frmmain
         ' patterns in Button4_Click are matched against.
         mFileStream = New System.IO.FileStream("c:\1.txt", System.IO.FileMode.Create)
         mStreamWriter = New System.IO.StreamWriter(mFileStream, System.Text.Encoding.Default)
-        message = Nothing
         message = WebBrowser1.Document.Body.InnerHtml
         mStreamWriter.Write(message)
         mStreamWriter.Close()

@@ -4,7 +4,6 @@
 Imports System.IO
 Imports System.Runtime.InteropServices
 Imports NPOI.SS.UserModel
-Imports NPOI.SS.Util
 Imports NPOI.HSSF.UserModel
 
 Namespace Microsoft.Office.Interop.Excel
@@ -149,13 +148,6 @@ Namespace Microsoft.Office.Interop.Excel
             End Get
         End Property
 
-        Public ReadOnly Property Range(ByVal Cell1 As String) As Range
-            Get
-                Dim area = CellRangeAddress.ValueOf(Cell1)
-                Return New Range(Me, area.FirstRow + 1, area.FirstColumn + 1, area.LastRow + 1, area.LastColumn + 1)
-            End Get
-        End Property
-
         ''' <summary>From the first used row and column to the last; a blank sheet gives cell A1.</summary>
         Public ReadOnly Property UsedRange As Range
             Get
@@ -199,12 +191,6 @@ Namespace Microsoft.Office.Interop.Excel
         Public ReadOnly Property Rows As Range
             Get
                 Return New Range(sheet, row1, col1, row2, col1)
-            End Get
-        End Property
-
-        Public ReadOnly Property Columns As Range
-            Get
-                Return New Range(sheet, row1, col1, row1, col2)
             End Get
         End Property
 
