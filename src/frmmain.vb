@@ -343,11 +343,11 @@ Public Class frmmain
         ' Rows already in the list were counted into the boxes when they were added.
         Dim firstNew As Integer = LVcontent.Items.Count
         If ChBsingle.Checked = False Then
-            Dim Sum2, sum, gangsum As Double
+            Dim goodsSum, orderSum, postageSum As Double
             If InStr(WebBrowser1.Document.Body.InnerHtml, "显示更多页码") Then
-                For Each HELet As HtmlElement In WebBrowser1.Document.GetElementsByTagName("a")
-                    If HELet.OuterHtml.Contains("return changePage('" & 11 & "')") Then
-                        HELet.InvokeMember("click")
+                For Each link As HtmlElement In WebBrowser1.Document.GetElementsByTagName("a")
+                    If link.OuterHtml.Contains("return changePage('" & 11 & "')") Then
+                        link.InvokeMember("click")
                         Exit For '找到就结束循环
                     End If
                 Next
@@ -357,145 +357,145 @@ Public Class frmmain
             ' queued messages at the DoEvents that follows.
             System.Threading.Thread.Sleep(Txttime.Text)
             Application.DoEvents()
-            Dim tmp As Integer
+            Dim pageCount As Integer
             ' If "var max_page" is absent, the capture is empty and the conversion to Integer
             ' throws before any page is read.
-            tmp = Regex.Match(WebBrowser1.Document.Body.InnerHtml, "var max_page = ""([\S\s]*?)"";").Groups(1).Value
-            ' Pages are visited from 1 to tmp in order. If no link for page i is found, the page
+            pageCount = Regex.Match(WebBrowser1.Document.Body.InnerHtml, "var max_page = ""([\S\s]*?)"";").Groups(1).Value
+            ' Pages are visited from 1 to pageCount in order. If no link for page i is found, the page
             ' loaded is parsed only for page 1; for a later page it was parsed at i - 1.
-            For i As Integer = 1 To tmp
+            For i As Integer = 1 To pageCount
                 Dim clicked As Boolean = False
-                For Each HELet As HtmlElement In WebBrowser1.Document.GetElementsByTagName("a")
-                    If HELet.OuterHtml.Contains("return changePage('" & i & "')") Then
-                        HELet.InvokeMember("click")
+                For Each link As HtmlElement In WebBrowser1.Document.GetElementsByTagName("a")
+                    If link.OuterHtml.Contains("return changePage('" & i & "')") Then
+                        link.InvokeMember("click")
                         clicked = True
-                        lbllog.Text = "共" & tmp & "页，正在打开第" & i & "页"
+                        lbllog.Text = "共" & pageCount & "页，正在打开第" & i & "页"
                         Exit For '找到就结束循环
                     End If
                 Next
                 If Not clicked AndAlso i > 1 Then Continue For
                 System.Threading.Thread.Sleep(Txttime.Text)
                 Application.DoEvents()
-                Dim tm2 As String = WebBrowser1.Document.Body.InnerHtml
+                Dim pageHtml As String = WebBrowser1.Document.Body.InnerHtml
                 ' The patterns expect upper-case tag names and unquoted class attributes. If
                 ' InnerHtml comes back in another form, every capture is empty.
                 Dim regex2 As New System.Text.RegularExpressions.Regex("<TD class=order-price([\S\s]*?)</TD></TR>")
-                Dim m2 As System.Text.RegularExpressions.MatchCollection = regex2.Matches(tm2)
-                Dim safstring2 As String
+                Dim m2 As System.Text.RegularExpressions.MatchCollection = regex2.Matches(pageHtml)
+                Dim orderHtml As String
                 For i2 As Integer = 0 To m2.Count - 1
-                    safstring2 = m2(i2).Value
-                    Dim tmp2, tmp3 As String
-                    tmp2 = Regex.Match(safstring2, "<STRONG class=J_OrderPrice>([\S\s]*?)</STRONG>").Groups(1).Value
-                    tmp3 = Regex.Match(safstring2, "<SPAN class=J_PostFee>([\S\s]*?)</SPAN>").Groups(1).Value
+                    orderHtml = m2(i2).Value
+                    Dim orderPrice, postFee As String
+                    orderPrice = Regex.Match(orderHtml, "<STRONG class=J_OrderPrice>([\S\s]*?)</STRONG>").Groups(1).Value
+                    postFee = Regex.Match(orderHtml, "<SPAN class=J_PostFee>([\S\s]*?)</SPAN>").Groups(1).Value
                     ' Each captured amount is a String read with Val, so cents are kept and an
                     ' empty capture counts as 0.
-                    sum += Val(tmp2)
-                    gangsum += Val(tmp3)
+                    orderSum += Val(orderPrice)
+                    postageSum += Val(postFee)
                 Next
                 Dim regex1 As New System.Text.RegularExpressions.Regex("<DIV class=pic-info>([\S\s]*?)<BR></TD>")
-                Dim m As System.Text.RegularExpressions.MatchCollection = regex1.Matches(tm2)
-                Dim safstring As String
+                Dim m As System.Text.RegularExpressions.MatchCollection = regex1.Matches(pageHtml)
+                Dim itemHtml As String
                 For i2 As Integer = 0 To m.Count - 1
                     Dim lvi As New ListViewItem()
                     ' Row numbers continue from the current count and are not renumbered after
                     ' deletions or merges.
                     lvi.Text = LVcontent.Items.Count + 1
-                    safstring = m(i2).Value
-                    Dim str, str2, str3, str4, str5, str6 As String
-                    str2 = Regex.Match(safstring, "商家编码:([\S\s]*?)</DIV>").Groups(1).Value
+                    itemHtml = m(i2).Value
+                    Dim colour, code, price, itemName, itemSize, quantity As String
+                    code = Regex.Match(itemHtml, "商家编码:([\S\s]*?)</DIV>").Groups(1).Value
                     ' Narrows to the desc block first, then takes the link text inside it, so
                     ' other links in the row are not picked up.
-                    str4 = Regex.Match(safstring, "<DIV class=desc>([\S\s]*?)<BR><A").Groups(1).Value
-                    str4 = Regex.Match(str4, "target=_blank>([\S\s]*?)</A>").Groups(1).Value
-                    str = Regex.Match(safstring, "<DIV class=props><SPAN>([\S\s]*?)</SPAN>").Groups(1).Value
+                    itemName = Regex.Match(itemHtml, "<DIV class=desc>([\S\s]*?)<BR><A").Groups(1).Value
+                    itemName = Regex.Match(itemName, "target=_blank>([\S\s]*?)</A>").Groups(1).Value
+                    colour = Regex.Match(itemHtml, "<DIV class=props><SPAN>([\S\s]*?)</SPAN>").Groups(1).Value
                     ' Drops everything up to and including the first colon: "Colour:Red" → "Red".
                     ' InStr returns 0 when there is no colon, so the whole text is kept.
-                    str = Microsoft.VisualBasic.Right(str, str.Length - InStr(str, ":"))
-                    str = Replace(str, "图片色", "")
-                    str = Replace(str, "图色", "")
-                    str3 = Regex.Match(safstring, "<TD class=price title=([\S\s]*?)>").Groups(1).Value
+                    colour = Microsoft.VisualBasic.Right(colour, colour.Length - InStr(colour, ":"))
+                    colour = Replace(colour, "图片色", "")
+                    colour = Replace(colour, "图色", "")
+                    price = Regex.Match(itemHtml, "<TD class=price title=([\S\s]*?)>").Groups(1).Value
                     ' Takes the second SPAN of the props. Removing 均码 below leaves one-size items
                     ' with an empty size.
-                    str5 = Regex.Match(safstring, "</SPAN><SPAN>([\S\s]*?)</SPAN>").Groups(1).Value
-                    str5 = Microsoft.VisualBasic.Right(str5, str5.Length - InStr(str5, ":"))
-                    str5 = Replace(str5, "均码", "")
-                    str6 = Regex.Match(safstring, "<TD class=num title=([\S\s]*?)>").Groups(1).Value
-                    lvi.SubItems.Add(str2)
-                    lvi.SubItems.Add(str4)
-                    lvi.SubItems.Add(str)
-                    lvi.SubItems.Add(str3)
-                    lvi.SubItems.Add(str5)
-                    lvi.SubItems.Add(str6)
+                    itemSize = Regex.Match(itemHtml, "</SPAN><SPAN>([\S\s]*?)</SPAN>").Groups(1).Value
+                    itemSize = Microsoft.VisualBasic.Right(itemSize, itemSize.Length - InStr(itemSize, ":"))
+                    itemSize = Replace(itemSize, "均码", "")
+                    quantity = Regex.Match(itemHtml, "<TD class=num title=([\S\s]*?)>").Groups(1).Value
+                    lvi.SubItems.Add(code)
+                    lvi.SubItems.Add(itemName)
+                    lvi.SubItems.Add(colour)
+                    lvi.SubItems.Add(price)
+                    lvi.SubItems.Add(itemSize)
+                    lvi.SubItems.Add(quantity)
                     LVcontent.Items.Add(lvi)
                 Next
             Next
             For i As Integer = firstNew To LVcontent.Items.Count - 1
                 ' Price times quantity over the rows this click added. Val("12.50") * Val("2") = 25.
-                Sum2 += Val(LVcontent.Items(i).SubItems(4).Text) * Val(LVcontent.Items(i).SubItems(6).Text)
+                goodsSum += Val(LVcontent.Items(i).SubItems(4).Text) * Val(LVcontent.Items(i).SubItems(6).Text)
             Next
-            lbllog.Text = "共" & tmp & "页，共用时" & DateDiff(DateInterval.Second, started, Now) & "秒!"
+            lbllog.Text = "共" & pageCount & "页，共用时" & DateDiff(DateInterval.Second, started, Now) & "秒!"
             TextBox4.Text = LVcontent.Items.Count
             ' The box text is converted to a number and this run's amount is added to it, so the
             ' boxes accumulate across clicks.
-            TextBox1.Text = TextBox1.Text + Sum2
-            TextBox2.Text = TextBox2.Text + sum
-            TextBox3.Text = TextBox3.Text + gangsum
+            TextBox1.Text = TextBox1.Text + goodsSum
+            TextBox2.Text = TextBox2.Text + orderSum
+            TextBox3.Text = TextBox3.Text + postageSum
 
 
         Else
             ' Single-page mode parses only the page currently loaded, after the same wait.
-            Dim Sum2, sum, gangsum As Double
+            Dim goodsSum, orderSum, postageSum As Double
             System.Threading.Thread.Sleep(Txttime.Text)
             Application.DoEvents()
-            Dim tm2 As String = WebBrowser1.Document.Body.InnerHtml
+            Dim pageHtml As String = WebBrowser1.Document.Body.InnerHtml
             Dim regex2 As New System.Text.RegularExpressions.Regex("<TD class=order-price([\S\s]*?)</TD></TR>")
-            Dim m2 As System.Text.RegularExpressions.MatchCollection = regex2.Matches(tm2)
-            Dim safstring2 As String
+            Dim m2 As System.Text.RegularExpressions.MatchCollection = regex2.Matches(pageHtml)
+            Dim orderHtml As String
             For i2 As Integer = 0 To m2.Count - 1
-                safstring2 = m2(i2).Value
-                Dim tmp2, tmp3 As String
-                tmp2 = Regex.Match(safstring2, "<STRONG class=J_OrderPrice>([\S\s]*?)</STRONG>").Groups(1).Value
-                tmp3 = Regex.Match(safstring2, "<SPAN class=J_PostFee>([\S\s]*?)</SPAN>").Groups(1).Value
+                orderHtml = m2(i2).Value
+                Dim orderPrice, postFee As String
+                orderPrice = Regex.Match(orderHtml, "<STRONG class=J_OrderPrice>([\S\s]*?)</STRONG>").Groups(1).Value
+                postFee = Regex.Match(orderHtml, "<SPAN class=J_PostFee>([\S\s]*?)</SPAN>").Groups(1).Value
                 ' Same per-order summing as the multi-page branch.
-                sum += Val(tmp2)
-                gangsum += Val(tmp3)
+                orderSum += Val(orderPrice)
+                postageSum += Val(postFee)
             Next
             Dim regex1 As New System.Text.RegularExpressions.Regex("<DIV class=pic-info>([\S\s]*?)<BR></TD>")
-            Dim m As System.Text.RegularExpressions.MatchCollection = regex1.Matches(tm2)
-            Dim safstring As String
+            Dim m As System.Text.RegularExpressions.MatchCollection = regex1.Matches(pageHtml)
+            Dim itemHtml As String
             For i2 As Integer = 0 To m.Count - 1
                 Dim lvi As New ListViewItem()
                 lvi.Text = LVcontent.Items.Count + 1
-                safstring = m(i2).Value
-                Dim str, str2, str3, str4, str5, str6 As String
-                str2 = Regex.Match(safstring, "商家编码:([\S\s]*?)</DIV>").Groups(1).Value
-                str4 = Regex.Match(safstring, "<DIV class=desc>([\S\s]*?)<BR><A").Groups(1).Value
-                str4 = Regex.Match(str4, "target=_blank>([\S\s]*?)</A>").Groups(1).Value
-                str = Regex.Match(safstring, "<DIV class=props><SPAN>([\S\s]*?)</SPAN>").Groups(1).Value
-                str = Microsoft.VisualBasic.Right(str, str.Length - InStr(str, ":"))
-                str = Replace(str, "图片色", "")
-                str = Replace(str, "图色", "")
-                str3 = Regex.Match(safstring, "<TD class=price title=([\S\s]*?)>").Groups(1).Value
-                str5 = Regex.Match(safstring, "</SPAN><SPAN>([\S\s]*?)</SPAN>").Groups(1).Value
-                str5 = Microsoft.VisualBasic.Right(str5, str5.Length - InStr(str5, ":"))
-                str5 = Replace(str5, "均码", "")
-                str6 = Regex.Match(safstring, "<TD class=num title=([\S\s]*?)>").Groups(1).Value
-                lvi.SubItems.Add(str2)
-                lvi.SubItems.Add(str4)
-                lvi.SubItems.Add(str)
-                lvi.SubItems.Add(str3)
-                lvi.SubItems.Add(str5)
-                lvi.SubItems.Add(str6)
+                itemHtml = m(i2).Value
+                Dim colour, code, price, itemName, itemSize, quantity As String
+                code = Regex.Match(itemHtml, "商家编码:([\S\s]*?)</DIV>").Groups(1).Value
+                itemName = Regex.Match(itemHtml, "<DIV class=desc>([\S\s]*?)<BR><A").Groups(1).Value
+                itemName = Regex.Match(itemName, "target=_blank>([\S\s]*?)</A>").Groups(1).Value
+                colour = Regex.Match(itemHtml, "<DIV class=props><SPAN>([\S\s]*?)</SPAN>").Groups(1).Value
+                colour = Microsoft.VisualBasic.Right(colour, colour.Length - InStr(colour, ":"))
+                colour = Replace(colour, "图片色", "")
+                colour = Replace(colour, "图色", "")
+                price = Regex.Match(itemHtml, "<TD class=price title=([\S\s]*?)>").Groups(1).Value
+                itemSize = Regex.Match(itemHtml, "</SPAN><SPAN>([\S\s]*?)</SPAN>").Groups(1).Value
+                itemSize = Microsoft.VisualBasic.Right(itemSize, itemSize.Length - InStr(itemSize, ":"))
+                itemSize = Replace(itemSize, "均码", "")
+                quantity = Regex.Match(itemHtml, "<TD class=num title=([\S\s]*?)>").Groups(1).Value
+                lvi.SubItems.Add(code)
+                lvi.SubItems.Add(itemName)
+                lvi.SubItems.Add(colour)
+                lvi.SubItems.Add(price)
+                lvi.SubItems.Add(itemSize)
+                lvi.SubItems.Add(quantity)
                 LVcontent.Items.Add(lvi)
             Next
             For i As Integer = firstNew To LVcontent.Items.Count - 1
-                Sum2 += Val(LVcontent.Items(i).SubItems(4).Text) * Val(LVcontent.Items(i).SubItems(6).Text)
+                goodsSum += Val(LVcontent.Items(i).SubItems(4).Text) * Val(LVcontent.Items(i).SubItems(6).Text)
             Next
             lbllog.Text = "当前页面共用时" & DateDiff(DateInterval.Second, started, Now) & "秒"
             TextBox4.Text = LVcontent.Items.Count
-            TextBox1.Text = TextBox1.Text + Sum2
-            TextBox2.Text = TextBox2.Text + sum
-            TextBox3.Text = TextBox3.Text + gangsum
+            TextBox1.Text = TextBox1.Text + goodsSum
+            TextBox2.Text = TextBox2.Text + orderSum
+            TextBox3.Text = TextBox3.Text + postageSum
         End If
     End Sub
     Public Sub Delay(ByVal a As Integer)
