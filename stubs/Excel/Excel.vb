@@ -3,6 +3,7 @@
 ' workbooks are real .xls files (and .xlsx/.xlsm where NPOI reads them).
 Imports System.IO
 Imports System.Runtime.InteropServices
+Imports NPOI.SS
 Imports NPOI.SS.UserModel
 Imports NPOI.HSSF.UserModel
 
@@ -132,7 +133,7 @@ Namespace Microsoft.Office.Interop.Excel
         ''' <summary>Every cell of the sheet.</summary>
         Public ReadOnly Property Cells As Range
             Get
-                Return New Range(Me, 1, 1, 65536, 256)
+                Return New Range(Me, 1, 1, SpreadsheetVersion.EXCEL97.MaxRows, SpreadsheetVersion.EXCEL97.MaxColumns)
             End Get
         End Property
 
@@ -144,7 +145,7 @@ Namespace Microsoft.Office.Interop.Excel
 
         Public ReadOnly Property Columns(ByVal Index As Integer) As Range
             Get
-                Return New Range(Me, 1, Index, 65536, Index)
+                Return New Range(Me, 1, Index, SpreadsheetVersion.EXCEL97.MaxRows, Index)
             End Get
         End Property
 
@@ -184,7 +185,7 @@ Namespace Microsoft.Office.Interop.Excel
 
         Public ReadOnly Property EntireColumn As Range
             Get
-                Return New Range(sheet, 1, col1, 65536, col2)
+                Return New Range(sheet, 1, col1, SpreadsheetVersion.EXCEL97.MaxRows, col2)
             End Get
         End Property
 
